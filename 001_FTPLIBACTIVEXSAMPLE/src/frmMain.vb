@@ -24,6 +24,15 @@ Friend Class frmMain
     Private m_lngFileSize As Integer
 
     'Control events
+    Private Sub cboTransMode_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        ' The items are in the order of TransferModes: 0 is ASCII and 1 is Image.
+        m_objFtpClient.TransferMode = cboTransMode.SelectedIndex
+    End Sub
+
+    Private Sub chkPassMode_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        m_objFtpClient.PassiveMode = (chkPassMode.CheckState = CheckState.Checked)
+    End Sub
+
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
         ' CancelAsyncMethod is only called while an operation is running.
         If m_objFtpClient.Busy Then
@@ -36,6 +45,21 @@ Friend Class frmMain
         ' thrown.
         On Error GoTo ErrHand
         m_objFtpClient.CloseControlConnection()
+        Exit Sub
+ErrHand:
+        MsgBox("Error = " & Err.Number & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)
+    End Sub
+
+    Private Sub cmdConnect_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        On Error GoTo ErrHand
+        With m_objFtpClient
+            .FtpServer = txtFtpHost.Text
+            .FtpPort = CInt(txtPortNumber.Text)
+            .UserName = txtUserName.Text
+            .Password = txtPassword.Text
+            .TimeOut = CInt(txtTimeOut.Text)
+            .Connect()
+        End With
         Exit Sub
 ErrHand:
         MsgBox("Error = " & Err.Number & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)

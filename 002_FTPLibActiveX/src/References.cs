@@ -152,7 +152,7 @@ namespace FTP_Lib_ActiveX {
         private void Init()
         {
             IConnectionPoint pCP;
-            Guid tmp = new Guid("86AB102D-92E3-4674-A875-76D17045FFE6");
+            Guid tmp = new Guid("86AB102D-E392-4674-A875-76D17045FFE6");
             m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
             m_ConnectionPoint = (IConnectionPoint)pCP;
             m_aEventSinkHelpers = new ArrayList();
