@@ -229,9 +229,10 @@ ErrHand:
             Exit Sub
         End If
 
-        ' Keeps the text after the last backslash, so "C:\data\a.txt" gives "a.txt". With no
-        ' backslash, InStrRev returns 0 and the whole string is kept.
-        Me.m_strFileName = Mid(Me.CommonDialog1Save.FileName, InStrRev(Me.CommonDialog1Save.FileName, "\") + 1)
+        ' Keeps the text after the last directory separator, so "C:\data\a.txt" on Windows and
+        ' "/data/a.txt" elsewhere give "a.txt". With no separator, InStrRev returns 0 and the whole
+        ' string is kept.
+        Me.m_strFileName = Mid(Me.CommonDialog1Save.FileName, InStrRev(Me.CommonDialog1Save.FileName, IO.Path.DirectorySeparatorChar) + 1)
         Me.m_lngFileSize = FileLen(Me.CommonDialog1Save.FileName)
 
         ' OnEnumFiles keys each entry as "F" plus its name, so this lookup finds a remote file of
@@ -336,7 +337,7 @@ ErrHand:
             Exit Sub
         End If
 
-        If (Me.ListView1.FocusedItem.Selected = False) Then
+        If (Me.ListView1.FocusedItem.Name = "GoToParent") Then
             strPath = Me.m_objFtpClient.CurrentDirectory
             ' The parent is found by cutting at the last "/". For example, "/pub/docs" gives
             ' "/pub". "/pub" has i = 1 and so gives "/".
@@ -346,6 +347,8 @@ ErrHand:
             Else
                 strPath = "/"
             End If
+        Else
+            strPath = Me.m_objFtpClient.CurrentDirectory & "/" & Me.ListView1.FocusedItem.Text
         End If
 
         Me.m_objFtpClient.SetCurrentDirectory(strPath)

@@ -238,6 +238,54 @@ Public Class FrmMainTests
         Assert.Empty(m_Replies)
     End Sub
 
+    <Fact>
+    Public Sub DoubleClickOpensAFolderAndTheParentEntryGoesBackUp()
+        Directory.CreateDirectory(Path.Combine(m_Server.Root, "docs"))
+        File.WriteAllText(Path.Combine(m_Server.Root, "docs", "inner.txt"), "x")
+        Connect()
+
+        DoubleClick(Item("docs"))
+        Assert.Equal("/docs", m_Form.txtDir.Text)
+        Assert.NotNull(Item("inner.txt"))
+
+        DoubleClick(m_Form.ListView1.Items("GoToParent"))
+        Assert.Equal("/", m_Form.txtDir.Text)
+        Assert.NotNull(Item("docs"))
+        Assert.Null(m_Form.ListView1.Items("GoToParent"))
+    End Sub
+
+    <Fact>
+    Public Sub UploadSendsANewFileThenResumesReplacesOrCancelsOverAnExistingOne()
+        Dim data = New Byte(99999) {}
+        Call New Random(2).NextBytes(data)
+        Dim local = Path.Combine(m_Local, "up.bin")
+        Dim remote = Path.Combine(m_Server.Root, "up.bin")
+        File.WriteAllBytes(local, data)
+        Dim progress As New List(Of Integer)
+        Connect()
+        AddHandler m_Form.m_objFtpClient.OnDataTransferProgress, Sub(bytes) progress.Add(bytes)
+
+        Upload(local)
+        Assert.Equal(data, File.ReadAllBytes(remote))
+        Assert.Equal("100000", Item("up.bin").SubItems(1).Text.Replace(" ", ""))
+        Assert.Equal(100000, progress.Max())
+
+        ' A shorter remote copy: Cancel leaves it, Yes resumes it.
+        File.WriteAllBytes(remote, data.Take(40000).ToArray())
+        m_Form.cmdGo.PerformClick()
+        WaitIdle()
+        Upload(local, "Cancel")
+        Assert.Equal(40000, New FileInfo(remote).Length)
+        Upload(local, "Yes")
+        Assert.Equal(data, File.ReadAllBytes(remote))
+
+        ' One as long: Yes replaces it.
+        Array.Reverse(data)
+        File.WriteAllBytes(local, data)
+        Upload(local, "Yes")
+        Assert.Equal(data, File.ReadAllBytes(remote))
+    End Sub
+
     ' Connects with the window's fields, answering the box that OnConnect shows, and waits for the
     ' listing.
     Private Sub Connect(Optional ByVal password As String = "YOUR_PASSWORD")
@@ -255,6 +303,22 @@ Public Class FrmMainTests
         Answer(localPath)
         Answer(answers)
         m_Form.cmdDownload.PerformClick()
+        WaitIdle()
+    End Sub
+
+    ' Uploads the local file, answering the file dialog (and its question whether to overwrite the
+    ' chosen file), then the prompts.
+    Private Sub Upload(ByVal localPath As String, ParamArray answers As String())
+        Answer(localPath, "OK")
+        Answer(answers)
+        m_Form.cmdUpload.PerformClick()
+        WaitIdle()
+    End Sub
+
+    Private Sub DoubleClick(ByVal listItem As ListViewItem)
+        listItem.Focused = True
+        listItem.Selected = True
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(m_Form.ListView1, {EventArgs.Empty})
         WaitIdle()
     End Sub
 
