@@ -16,7 +16,6 @@ Public Class FrmMainTests
     Private ReadOnly m_Local As String = Path.Combine(Path.GetTempPath(), "local-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly m_Replies As New Queue(Of String)
     Private ReadOnly m_Timer As New Windows.Forms.Timer With {.Interval = 50}
-    Private m_Answered As Form
 
     Public Sub New(ByVal server As FtpServer)
         m_Server = server
@@ -30,6 +29,12 @@ Public Class FrmMainTests
         m_Timer.Start()
         m_Form = New frmMain
         m_Form.Show()
+        ' The file dialog opens in the test's own folder: Mono's dialog can hang making thumbnails
+        ' of images elsewhere. The window's own prompts are answered; Mono's question whether to
+        ' overwrite the chosen file, a box opened by the dialog's button and so out of this timer's
+        ' reach, is left out.
+        m_Form.CommonDialog1Save.InitialDirectory = m_Local
+        m_Form.CommonDialog1Save.OverwritePrompt = False
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -187,11 +192,11 @@ Public Class FrmMainTests
 
         ' Yes appends what the local file lacks; No writes a new file.
         File.WriteAllBytes(local, New Byte(99999) {})
-        Download("data.bin", local, "OK", "Yes")
+        Download("data.bin", local, "Yes")
         Assert.Equal(New Byte(99999) {}.Concat(data.Skip(100000)), File.ReadAllBytes(local))
 
         File.WriteAllBytes(local, New Byte(99999) {})
-        Download("data.bin", local, "OK", "No")
+        Download("data.bin", local, "No")
         Assert.Equal(data, File.ReadAllBytes(local))
     End Sub
 
@@ -306,10 +311,9 @@ Public Class FrmMainTests
         WaitIdle()
     End Sub
 
-    ' Uploads the local file, answering the file dialog (and its question whether to overwrite the
-    ' chosen file), then the prompts.
+    ' Uploads the local file, answering the file dialog, then the prompts.
     Private Sub Upload(ByVal localPath As String, ParamArray answers As String())
-        Answer(localPath, "OK")
+        Answer(localPath)
         Answer(answers)
         m_Form.cmdUpload.PerformClick()
         WaitIdle()
@@ -344,9 +348,6 @@ Public Class FrmMainTests
     ' typing the reply, then OK or Save.
     Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
         Dim dialog = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f IsNot m_Form AndAlso f.Visible)
-        ' A dialog closes after its button is clicked; it is answered once.
-        If dialog Is m_Answered Then Return
-        m_Answered = dialog
         If dialog Is Nothing Then Return
         ' A box that no reply expects is closed, so that the test fails rather than waits.
         If m_Replies.Count = 0 Then
@@ -360,8 +361,7 @@ Public Class FrmMainTests
             box.Text = reply
             reply = If(TypeOf box Is TextBox, "OK", "Save")
         End If
-        ' Clicked after this tick, since a click may open a box of its own, which this timer answers.
-        dialog.BeginInvoke(New Action(AddressOf controls.OfType(Of Button)().First(Function(b) b.Text = reply).PerformClick))
+        controls.OfType(Of Button)().First(Function(b) b.Text = reply).PerformClick()
     End Sub
 
     Private Sub WaitIdle()
