@@ -228,7 +228,7 @@ namespace FTP_Lib_ActiveX
 
         private void CheckConnection()
         {
-            if (m_Client == null || !m_Client.IsConnected)
+            if (!m_Client.IsConnected)
             {
                 throw new InvalidOperationException("The control connection is not open.");
             }

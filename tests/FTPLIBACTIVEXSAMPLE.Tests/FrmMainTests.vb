@@ -305,17 +305,17 @@ Public Class FrmMainTests
     ' Downloads the list's entry to the local path, answering the save dialog, then the prompts.
     Private Sub Download(ByVal name As String, ByVal localPath As String, ParamArray answers As String())
         Item(name).Focused = True
-        Answer(localPath)
-        Answer(answers)
-        m_Form.cmdDownload.PerformClick()
-        WaitIdle()
+        Transfer(m_Form.cmdDownload, localPath, answers)
     End Sub
 
-    ' Uploads the local file, answering the file dialog, then the prompts.
     Private Sub Upload(ByVal localPath As String, ParamArray answers As String())
+        Transfer(m_Form.cmdUpload, localPath, answers)
+    End Sub
+
+    Private Sub Transfer(ByVal button As Button, ByVal localPath As String, ByVal answers As String())
         Answer(localPath)
         Answer(answers)
-        m_Form.cmdUpload.PerformClick()
+        button.PerformClick()
         WaitIdle()
     End Sub
 
