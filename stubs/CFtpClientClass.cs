@@ -167,7 +167,22 @@ namespace FTP_Lib_ActiveX
             m_Client.Config.DataConnectionType = PassiveMode ? FtpDataConnectionType.PASV : FtpDataConnectionType.PORT;
             m_Client.Config.DownloadDataType = m_Client.Config.UploadDataType = TransferMode == TransferModes.tmASCII ? FtpDataType.ASCII : FtpDataType.Binary;
             m_Client.Config.ReadTimeout = m_Client.Config.DataConnectionConnectTimeout = m_Client.Config.DataConnectionReadTimeout = TimeOut * 1000;
-            Task.Run(() => work(cancel.Token)).ContinueWith(task =>
+            Task.Run(async () =>
+            {
+                try
+                {
+                    await work(cancel.Token);
+                }
+                finally
+                {
+                    // A cancelled transfer leaves the server's reply to it on the control
+                    // connection. It is read here, so that the next command gets its own.
+                    while (cancel.IsCancellationRequested && m_Client.IsConnected && m_Client.LastReply.Type == FtpResponseType.PositivePreliminary)
+                    {
+                        await m_Client.GetReply(CancellationToken.None);
+                    }
+                }
+            }).ContinueWith(task =>
             {
                 var status = StatusOf(task, cancel.Token);
                 Post(() =>

@@ -60,6 +60,7 @@ ErrHand:
             .TimeOut = CInt(txtTimeOut.Text)
             .Connect()
         End With
+        ListView1.Items.Clear()
         Exit Sub
 ErrHand:
         MsgBox("Error = " & Err.Number & vbCrLf & Err.Description, MsgBoxStyle.Exclamation)

@@ -215,10 +215,17 @@ Public Class FrmMainTests
         Assert.Equal(AsyncResultStatusConstants.arStatusCancel, statuses.Single())
         Assert.True(New FileInfo(Path.Combine(m_Local, "slow.bin")).Length < 2000000)
         Assert.Equal("", m_Form.lblTransferInfo.Text)
+
+        ' The control connection is left ready for the next command.
+        Answer("after")
+        m_Form.cmdMakeFolder.PerformClick()
+        WaitIdle()
+        Assert.True(Directory.Exists(Path.Combine(m_Server.Root, "after")))
     End Sub
 
     <Fact>
     Public Sub QuitSessionSendsQuitAndThenHasNoSessionToQuit()
+        File.WriteAllText(Path.Combine(m_Server.Root, "a.txt"), "a")
         Connect()
         m_Form.cmdQuitSession.PerformClick()
         WaitIdle()
@@ -228,6 +235,10 @@ Public Class FrmMainTests
         Answer("OK")
         m_Form.cmdQuitSession.PerformClick()
         Assert.Empty(m_Replies)
+
+        ' Connecting again lists each entry once.
+        Connect()
+        Assert.Equal({"Fa.txt"}, From i As ListViewItem In m_Form.ListView1.Items Select i.Name)
     End Sub
 
     <Fact>
