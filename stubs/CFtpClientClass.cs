@@ -136,12 +136,12 @@ namespace FTP_Lib_ActiveX
             }, (sink, status) => sink.OnRenameFile(status));
         }
 
-        // True writes a new local file; False appends what the local file lacks, from its length.
+        // True appends what the local file lacks, from its length; False writes a new local file.
         // Given progress to report, FluentFTP reads no more than the file's size, which an ASCII
         // transfer exceeds: ASCII downloads report none.
-        public void DownloadFile(string strRemoteFile, string strLocalFile, bool blnNewFile)
+        public void DownloadFile(string strRemoteFile, string strLocalFile, bool blnAppendMode)
         {
-            var mode = blnNewFile ? FtpLocalExists.Overwrite : FtpLocalExists.Resume;
+            var mode = blnAppendMode ? FtpLocalExists.Resume : FtpLocalExists.Overwrite;
             var progress = TransferMode == TransferModes.tmASCII ? null : this;
             Run(async token => Check(await m_Client.DownloadFile(strLocalFile, strRemoteFile, mode, FtpVerify.None, progress, token)),
                 (sink, status) => sink.OnDownloadFile(status), FtpSessionStates.ftpDownloading, FtpSessionStates.ftpDownloadComplete);

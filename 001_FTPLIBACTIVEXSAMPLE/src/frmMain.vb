@@ -69,6 +69,10 @@ ErrHand:
     Private Sub cmdDeleteFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDeleteFile.Click
         Dim strPath As String
 
+        If Me.ListView1.FocusedItem Is Nothing Then
+            Exit Sub
+        End If
+
         strPath = m_objFtpClient.CurrentDirectory & "/" & ListView1.FocusedItem.Text
         m_objFtpClient.DeleteFile(strPath)
     End Sub
@@ -93,7 +97,8 @@ ErrHand:
             .Title = "Download file and save as..."
             .Filter = "All Files (*.*)|*.*"
             .FileName = ListView1.FocusedItem.Text
-            .ShowDialog()
+            .CheckFileExists = False
+            If .ShowDialog() = DialogResult.Cancel Then Exit Sub
         End With
 
         ' On Error Resume Next is active, so a failed dialog is detected here instead of raising.
@@ -122,7 +127,7 @@ ErrHand:
                 vbCrLf & _
                 "Note: If you choose No new file will be created."
                 vbResponse = MsgBox(strMsg, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "File already exists")
-                If vbResponse = MsgBoxResult.No Then
+                If vbResponse = MsgBoxResult.Yes Then
                     blnAppendMode = True
                 ElseIf vbResponse = MsgBoxResult.Cancel Then
                     Exit Sub
@@ -140,7 +145,7 @@ ErrHand:
                 If vbResponse = MsgBoxResult.Yes Then
                     Exit Sub
                 Else
-                    blnAppendMode = True
+                    blnAppendMode = False
                 End If
 
             End If
@@ -179,6 +184,10 @@ ErrHand:
     Private Sub cmdRemoveFolder_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRemoveFolder.Click
         Dim strPath As String
 
+        If Me.ListView1.FocusedItem Is Nothing Then
+            Exit Sub
+        End If
+
         strPath = m_objFtpClient.CurrentDirectory & "/" & ListView1.FocusedItem.Text
         m_objFtpClient.RemoveDirectory(strPath)
     End Sub
@@ -187,6 +196,10 @@ ErrHand:
         Dim strName As String
         Dim strOldPath As String
         Dim strNewPath As String
+
+        If Me.ListView1.FocusedItem Is Nothing Then
+            Exit Sub
+        End If
 
         strName = InputBox("New name:")
 
@@ -219,7 +232,8 @@ ErrHand:
         With Me.CommonDialog1Save
             .Title = "Select file to upload"
             .Filter = "All Files (*.*)|*.*"
-            .ShowDialog()
+            .CheckFileExists = True
+            If .ShowDialog() = DialogResult.Cancel Then Exit Sub
         End With
 
         If Err.Number Then

@@ -120,7 +120,7 @@ namespace FTP_Lib_ActiveX
         void RemoveDirectory(string strPath);
         void DeleteFile(string strPath);
         void RenameFile(string strOldPath, string strNewPath);
-        void DownloadFile(string strRemoteFile, string strLocalFile, bool blnNewFile);
+        void DownloadFile(string strRemoteFile, string strLocalFile, bool blnAppendMode);
         void UploadFile(string strLocalFile, string strRemoteFile, int lngStartPosition);
         
         event __CFtpClient_OnConnectEventHandler OnConnect;

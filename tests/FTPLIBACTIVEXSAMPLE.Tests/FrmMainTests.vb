@@ -173,6 +173,12 @@ Public Class FrmMainTests
         WaitIdle()
         Assert.Empty(m_Form.ListView1.Items)
         Assert.False(Directory.Exists(Path.Combine(m_Server.Root, "made")))
+
+        ' With no entry in the list, the buttons that act on one do nothing.
+        m_Form.cmdDeleteFile.PerformClick()
+        m_Form.cmdRemoveFolder.PerformClick()
+        Answer("c.txt")
+        m_Form.cmdRename.PerformClick()
     End Sub
 
     <Fact>
@@ -185,6 +191,12 @@ Public Class FrmMainTests
         Connect()
         AddHandler m_Form.m_objFtpClient.OnDataTransferProgress, Sub(bytes) progress.Add(bytes)
 
+        ' A cancelled save dialog downloads nothing.
+        Item("data.bin").Focused = True
+        m_Form.cmdDownload.PerformClick()
+        WaitIdle()
+        Assert.DoesNotContain("RETR", m_Form.RichTextBox1.Text)
+
         Download("data.bin", local)
         Assert.Equal(data, File.ReadAllBytes(local))
         Assert.Equal(300000, progress.Max())
@@ -196,6 +208,11 @@ Public Class FrmMainTests
         Assert.Equal(New Byte(99999) {}.Concat(data.Skip(100000)), File.ReadAllBytes(local))
 
         File.WriteAllBytes(local, New Byte(99999) {})
+        Download("data.bin", local, "No")
+        Assert.Equal(data, File.ReadAllBytes(local))
+
+        ' A local file as long: No to cancelling writes a new file.
+        File.WriteAllBytes(local, New Byte(299999) {})
         Download("data.bin", local, "No")
         Assert.Equal(data, File.ReadAllBytes(local))
     End Sub
