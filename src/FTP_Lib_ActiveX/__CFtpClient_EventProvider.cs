@@ -154,7 +154,7 @@ namespace FTP_Lib_ActiveX {
             IConnectionPoint pCP;
             Guid tmp = new Guid("86AB102D-E392-4674-A875-76D17045FFE6");
             m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            m_ConnectionPoint = (IConnectionPoint)pCP;
+            m_ConnectionPoint = pCP;
             m_aEventSinkHelpers = new ArrayList();
         }
 
