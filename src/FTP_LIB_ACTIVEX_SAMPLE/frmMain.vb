@@ -453,11 +453,11 @@ ErrHand:
                         ' Folders always use image 2, whatever their extension.
                         i = 2
                     Else
-                        i = GetImageNumber((objFtpFile.FileName))
+                        i = GetImageNumber(objFtpFile.FileName)
                     End If
 
                     'Add a new object to the listview control...
-                    objListViewItem = Me.ListView1.Items.Add("F" & objFtpFile.FileName, (objFtpFile.FileName), i)
+                    objListViewItem = Me.ListView1.Items.Add("F" & objFtpFile.FileName, objFtpFile.FileName, i)
 
                     'File size...
                     If objListViewItem.SubItems.Count > 1 Then
@@ -632,13 +632,13 @@ ErrHand:
     ''' Returns True only for an existing path that is not a directory.
     ''' </summary>
     Private Function FileExists(ByRef strFileName As String) As Boolean
-        On Error GoTo L0
+        On Error GoTo ErrHand
         Dim nFileAttributes As FileAttribute
 
-        ' GetAttr raises for a missing path. The jump to L0 then leaves the default result, False.
+        ' GetAttr raises for a missing path. The jump to ErrHand leaves the default result, False.
         nFileAttributes = GetAttr(strFileName)
         FileExists = ((nFileAttributes And FileAttribute.Directory) = 0)
         Exit Function
-L0:
+ErrHand:
     End Function
 End Class
